@@ -1,0 +1,15 @@
+' Supplies fixed build metadata: a timestamp from a constant tick count and a constant display
+' label.
+Friend Module BuildTimeStampModule
+    ''' <summary>Returns build date (UTC)</summary>
+    Public Function GetBuildTimestampUTC() As DateTime
+        Dim tickValue As Long = 639326039582499018L
+        ' Kind stays Unspecified, so callers must treat the result as UTC themselves.
+        Return New DateTime(tickValue)
+    End Function
+
+
+    ''' <summary>Build info string for display</summary>
+    Public Const GetBuildInfo As String = "Release build: 2026-12-11"
+
+End Module
