@@ -83,12 +83,12 @@ Public Class Form1
     End Sub
 
     Private Sub DefaultDB_Click(sender As Object, e As EventArgs) Handles DefaultDB.Click
-        ' Unlike UseDB, this only changes the settings and text boxes; the filter lists stay as
-        ' they are until Use or Clear is pressed.
+        ' Like UseDB, this reloads the filter lists from the default database.
         My.Settings.DB = My.Settings.DefaultDB
         My.Settings.Server = My.Settings.DefaultServer
         SQLServerName.Text = My.Settings.Server
         DBName.Text = My.Settings.DB
+        ClearForm()
     End Sub
 
     Private Sub Clear_Click(sender As Object, e As EventArgs) Handles Clear.Click
@@ -389,7 +389,7 @@ Public Class Form1
         If Not Ticks Then
             Ticks = True
             ClearForm()
-            ResultMessage.Text = "Release build: 2026-12-11"
+            ResultMessage.Text = GetBuildInfo
         End If
     End Sub
 
