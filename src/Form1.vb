@@ -60,8 +60,8 @@ Public Class Form1
         OneShotUI.Start()
         ' This timer starts idle polling at one second; the tick handler switches it to ten
         ' seconds while Continuous is checked.
-        ContinousTimer.Interval = 1 * 1000
-        ContinousTimer.Start()
+        ContinuousTimer.Interval = 1 * 1000
+        ContinuousTimer.Start()
 
         AcceptButton = Search
         ' The combo box holds the enum values themselves, so FetchDataToUI compares SelectedItem
@@ -114,22 +114,22 @@ Public Class Form1
         FetchDataToUI(AlsoClipboard:=True, OnlyTop50:=False)
     End Sub
 
-    Private WithEvents ContinousTimer As New Timer ' Will fetch
-    Private Sub ContinousTimer_Tick(sender As Object, e As EventArgs) Handles ContinousTimer.Tick
+    Private WithEvents ContinuousTimer As New Timer
+    Private Sub ContinuousTimer_Tick(sender As Object, e As EventArgs) Handles ContinuousTimer.Tick
         ' Stopping first means no second tick can run while FetchDataToUI is busy, because
         ' FetchDataToUI calls Application.DoEvents; the timer is started again at the end.
-        ContinousTimer.Stop()
+        ContinuousTimer.Stop()
         ' The top-50 fetch ignores the time range, so the pickers are disabled while Continuous is
         ' checked.
         StartTime.Enabled = Not Continuous.Checked
         EndTime.Enabled = Not Continuous.Checked
         If Not Continuous.Checked Then
-            ContinousTimer.Interval = 1 * 1000
+            ContinuousTimer.Interval = 1 * 1000
         Else
-            ContinousTimer.Interval = 10 * 1000
-            If Continuous.Checked Then FetchDataToUI(AlsoClipboard:=False, OnlyTop50:=True)
+            ContinuousTimer.Interval = 10 * 1000
+            FetchDataToUI(AlsoClipboard:=False, OnlyTop50:=True)
         End If
-        ContinousTimer.Start()
+        ContinuousTimer.Start()
     End Sub
 
     Private Sub SetupResultsView()
