@@ -255,7 +255,7 @@ Public Class Form1
         Try
             Dim DBAccess As New DBAccessClass(False)
             Dim WhereClauses As New List(Of String)
-            Dim TableOperatons As String = "FROM [dbo].[PrintLog]"
+            Dim FromClause As String = "FROM [dbo].[PrintLog]"
 
             ' Server and printer must match exactly, while user and job names below are wrapped in
             ' % for a LIKE substring match.
@@ -292,7 +292,7 @@ Public Class Form1
                 Dim WhereClauseString As String = GetWhereClauseString(WhereClauses)
                 ' The row count is read first so the user can be warned before a very large result
                 ' is loaded.
-                Table = DBAccess.QueryDB("SELECT COUNT(*) AS Count " & TableOperatons & WhereClauseString, ConnString, Nothing, False, 100)
+                Table = DBAccess.QueryDB("SELECT COUNT(*) AS Count " & FromClause & WhereClauseString, ConnString, Nothing, False, 100)
                 Dim Count As Long = 0
                 For Each DictionaryRow As Dictionary(Of String, Object) In Table
                     If DictionaryRow.TryGetValue("Count", Count) Then Exit For
@@ -305,19 +305,19 @@ Public Class Form1
                 End If
                 If Count > 200000 Then
                     If MsgBox("Really? How about only the top " & 200000I.ToString("N0") & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                        Table = DBAccess.QueryDB("SELECT TOP 200000 * " & TableOperatons & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
+                        Table = DBAccess.QueryDB("SELECT TOP 200000 * " & FromClause & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
                     Else
-                        Table = DBAccess.QueryDB("SELECT * " & TableOperatons & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
+                        Table = DBAccess.QueryDB("SELECT * " & FromClause & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
                     End If
                 Else
-                    Table = DBAccess.QueryDB("SELECT * " & TableOperatons & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
+                    Table = DBAccess.QueryDB("SELECT * " & FromClause & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
                 End If
 
             Else
                 Dim WhereClauseString As String = GetWhereClauseString(WhereClauses)
                 ' Continuous mode shows only the 50 newest jobs that match the other filters; it
                 ' skips the count query and the time range.
-                Table = DBAccess.QueryDB("SELECT TOP 50 * " & TableOperatons & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
+                Table = DBAccess.QueryDB("SELECT TOP 50 * " & FromClause & WhereClauseString & "ORDER BY TimeStamp DESC", ConnString, Nothing, False, 100)
             End If
 
             Dim JobCount As Long = 0
