@@ -323,7 +323,7 @@ Public Class Form1
             Dim JobCount As Long = 0
             Dim PageCount As Long = 0
             Dim ByteCount As Long = 0
-            Dim SAPnoOfPages As Long = 0
+            Dim PassThroughJobCount As Long = 0
             ' Starts a new clipboard buffer with its header row before any rows are added.
             If AlsoClipboard Then AddEntryToClip(Nothing, True, False)
             For Each DictionaryRow As Dictionary(Of String, Object) In Table
@@ -341,12 +341,12 @@ Public Class Form1
                 ByteCount += JobInfo.ByteCount
                 ' Counts jobs with zero pages but some bytes, so a job with zero pages and zero
                 ' bytes matches the PassThrough filter but is not counted in this total.
-                If JobInfo.PageCount = 0 AndAlso JobInfo.ByteCount > 0 Then SAPnoOfPages += 1
+                If JobInfo.PageCount = 0 AndAlso JobInfo.ByteCount > 0 Then PassThroughJobCount += 1
                 AddEntryToResults(JobInfo)
                 If AlsoClipboard Then AddEntryToClip(JobInfo, False, False)
             Next
             ResultMessage.Text = JobCount.ToString("N0") & " jobs, " &
-                                 SAPnoOfPages.ToString("N0") & " passthrough (SAP), " &
+                                 PassThroughJobCount.ToString("N0") & " passthrough (SAP), " &
                                  PageCount.ToString("N0") & " pages, " &
                                  ByteCount.ToString("N0") & " bytes."
             ' Copies the collected text and resets the buffer only after every row has been added.
