@@ -158,7 +158,7 @@ Public Class Form1
             Static RowWhite As Boolean = False
             ' Captured once, on the first call, as the list's own back colour for the rows that
             ' are not shaded.
-            Static ColorstandardBackground As Color = .BackColor
+            Static StandardBackColor As Color = .BackColor
             Dim LvItem As New ListViewItem(Entry.TimeStamp)
             LvItem.SubItems.Add(Entry.ServerName)
             LvItem.SubItems.Add(Entry.PrinterName)
@@ -168,7 +168,7 @@ Public Class Form1
             LvItem.SubItems.Add(Entry.ByteCount)
             LvItem.SubItems.Add(Entry.RecordID)
             RowWhite = Not RowWhite
-            If RowWhite Then LvItem.BackColor = Color.WhiteSmoke Else LvItem.BackColor = ColorstandardBackground
+            If RowWhite Then LvItem.BackColor = Color.WhiteSmoke Else LvItem.BackColor = StandardBackColor
             .Items.Add(LvItem)
         End With
     End Sub
