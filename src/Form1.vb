@@ -385,9 +385,9 @@ Public Class Form1
     Private Sub OneShotUI_Tick(sender As Object, e As EventArgs) Handles OneShotUI.Tick
         OneShotUI.Stop()
         ' The static flag makes the reset run only once, even if this timer is started again.
-        Static Ticks As Boolean = False
-        If Not Ticks Then
-            Ticks = True
+        Static HasRun As Boolean = False
+        If Not HasRun Then
+            HasRun = True
             ClearForm()
             ResultMessage.Text = GetBuildInfo
         End If
