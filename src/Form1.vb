@@ -405,23 +405,19 @@ Public Class Form1
             Dim ServerNameString As String
             Dim PrinterNameString As String
             Dim UserNameString As String
-            Dim Object_ As Object
             EntriesTable = DBAccess.QueryDB("SELECT DISTINCT [ServerName] FROM [dbo].[PrintLog] ORDER BY [ServerName] ASC", ConnString, Nothing, False, 100)
             For Each DictionaryRow As Dictionary(Of String, Object) In EntriesTable
-                ServerNameString = String.Empty
-                DictionaryRow.TryGetValue("ServerName", Object_) : ServerNameString = CType(Object_, String)
+                DictionaryRow.TryGetValue("ServerName", ServerNameString)
                 ServerNames.Items.Add(ServerNameString)
             Next
             EntriesTable = DBAccess.QueryDB("SELECT DISTINCT [PrinterName] FROM [dbo].[PrintLog] ORDER BY [PrinterName] ASC", ConnString, Nothing, False, 100)
             For Each DictionaryRow As Dictionary(Of String, Object) In EntriesTable
-                PrinterNameString = String.Empty
-                DictionaryRow.TryGetValue("PrinterName", Object_) : PrinterNameString = CType(Object_, String)
+                DictionaryRow.TryGetValue("PrinterName", PrinterNameString)
                 PrinterNames.Items.Add(PrinterNameString)
             Next
             EntriesTable = DBAccess.QueryDB("SELECT DISTINCT [UserName] FROM [dbo].[PrintLog] ORDER BY [UserName] ASC", ConnString, Nothing, False, 100)
             For Each DictionaryRow As Dictionary(Of String, Object) In EntriesTable
-                UserNameString = String.Empty
-                DictionaryRow.TryGetValue("UserName", Object_) : UserNameString = CType(Object_, String)
+                DictionaryRow.TryGetValue("UserName", UserNameString)
                 UserNames.Items.Add(UserNameString)
             Next
         Catch ex As Exception
