@@ -374,7 +374,7 @@ Public Class Form1
             WhereClauseStringBuilder.Append(" ")
             WhereClauseStringBuilder.Append(WhereClauses(Index))
             ' AND is placed only between clauses, never after the last one.
-            If Index < WhereClauses.Count - 1 Then If WhereClauses.Count <> 0 Then WhereClauseStringBuilder.Append(" AND")
+            If Index < MaxIndex Then WhereClauseStringBuilder.Append(" AND")
         Next
         WhereClauseStringBuilder.Append(" ")
         Return WhereClauseStringBuilder.ToString
