@@ -10,6 +10,6 @@ Friend Module BuildTimeStampModule
 
 
     ''' <summary>Build info string for display</summary>
-    Public Const GetBuildInfo As String = "Release build: 2026-12-11"
+    Public Const BuildInfo As String = "Release build: 2026-12-11"
 
 End Module

@@ -389,7 +389,7 @@ Public Class Form1
         If Not HasRun Then
             HasRun = True
             ClearForm()
-            ResultMessage.Text = GetBuildInfo
+            ResultMessage.Text = BuildInfo
         End If
     End Sub
 

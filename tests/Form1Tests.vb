@@ -30,7 +30,7 @@ Public Class Form1Tests
         Dialogs.Clear()
         Form = New Form1
         Form.Show()
-        WaitFor(Function() Form.ResultMessage.Text = GetBuildInfo)
+        WaitFor(Function() Form.ResultMessage.Text = BuildInfo)
     End Sub
 
     <TearDown>
@@ -47,7 +47,7 @@ Public Class Form1Tests
         Assert.AreEqual("localhost", Form.SQLServerName.Text)
         Assert.AreEqual("PrintUsage", Form.DBName.Text)
         Assert.AreEqual("PrintUsage", Settings.Default.DB)
-        Assert.AreEqual(GetBuildInfo, Form.ResultMessage.Text)
+        Assert.AreEqual(BuildInfo, Form.ResultMessage.Text)
     End Sub
 
     <Test>
