@@ -3,9 +3,8 @@
 Friend Module BuildTimeStampModule
     ''' <summary>Returns build date (UTC)</summary>
     Public Function GetBuildTimestampUTC() As DateTime
-        Dim tickValue As Long = 639326039582499018L
         ' Kind stays Unspecified, so callers must treat the result as UTC themselves.
-        Return New DateTime(tickValue)
+        Return New DateTime(639326039582499018L)
     End Function
 
 
